@@ -5,6 +5,7 @@ Imports WindowsApplication13
 ''' by a timer that ticks inside its modal loop.
 ''' </summary>
 Public Class ExportDxfTests
+    Private shown As String = Nothing
     Private ReadOnly folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName
 
     ''' <summary>
@@ -29,6 +30,16 @@ Public Class ExportDxfTests
 
     Private Shared Function Answer(ByVal text As String) As Action(Of Form)
         Return Sub(box) box.Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick()
+    End Function
+
+    ''' <summary>
+    ''' Answers like Answer, and keeps the box's caption in shown.
+    ''' </summary>
+    Private Function Noting(ByVal text As String) As Action(Of Form)
+        Return Sub(box)
+                   shown = box.Text
+                   Answer(text)(box)
+               End Sub
     End Function
 
     Private Shared Function SaveAs(ByVal path As String) As Action(Of Form)
@@ -107,13 +118,9 @@ Public Class ExportDxfTests
     Public Sub ExportWritesTheClosedOutlineAndThenClosingAsksNothing()
         SetPoints(10, 20, 30.5, 20, 30.5, 45.25)
         Dim f As exportdxf = Browsed("plot.dxf")
-        Dim reported As String = Nothing
-        OnTop(Sub(box)
-                  reported = box.Text
-                  Answer("OK")(box)
-              End Sub)
+        OnTop(Noting("OK"))
         f.Button2.PerformClick()
-        Assert.Equal("Export to DXF", reported)
+        Assert.Equal("Export to DXF", shown)
 
         Dim lines() As String = IO.File.ReadAllLines(f.TextBox1.Text)
         Assert.Equal({"  0", "SECTION", "  2", "HEADER"}, lines.Take(4))
@@ -124,14 +131,11 @@ Public Class ExportDxfTests
         AssertLine(drawn(1), 1, 2)
         AssertLine(drawn(2), 2, 0)
 
-        Dim asked As Boolean = False
-        Dim t As Timer = OnTop(Sub(box)
-                                   asked = True
-                                   Answer("Yes")(box)
-                               End Sub)
+        shown = Nothing
+        Dim t As Timer = OnTop(Noting("Yes"))
         f.Close()
         t.Stop()
-        Assert.False(asked)
+        Assert.Null(shown)
         Assert.True(f.IsDisposed)
     End Sub
 
@@ -150,13 +154,9 @@ Public Class ExportDxfTests
     Public Sub ClosingBeforeExportWarnsWhereNoKeepsTheDialogAndYesClosesIt()
         Dim f As New exportdxf
         f.Show()
-        Dim warning As String = Nothing
-        OnTop(Sub(box)
-                  warning = box.Text
-                  Answer("No")(box)
-              End Sub)
+        OnTop(Noting("No"))
         f.ToolStripButton1.PerformClick()
-        Assert.Equal("Belsavex Area from Coordinates Calculator v1.1", warning)
+        Assert.Equal("Belsavex Area from Coordinates Calculator v1.1", shown)
         Assert.True(f.Visible)
         OnTop(Answer("Yes"))
         f.Close()
@@ -169,13 +169,9 @@ Public Class ExportDxfTests
         Dim f As exportdxf = Browsed("taken.dxf")
         IO.Directory.CreateDirectory(f.TextBox1.Text)
         Assert.ThrowsAny(Of Exception)(Sub() f.Button2.PerformClick())
-        Dim warned As Boolean = False
-        OnTop(Sub(box)
-                  warned = True
-                  Answer("Yes")(box)
-              End Sub)
+        OnTop(Noting("Yes"))
         f.Close()
-        Assert.True(warned)
+        Assert.Equal("Belsavex Area from Coordinates Calculator v1.1", shown)
     End Sub
 
     <Fact>
