@@ -1485,8 +1485,9 @@ Public Class exportdxf
 
     ''' <summary>
     ''' Writes one LINE entity into the ENTITIES section opened by dxf_init. The parameters are
-    ''' untyped and are printed in whatever form PrintLine gives them. Button2_Click passes Easting
-    ''' as x and Northing as y, start point first.
+    ''' untyped; the coordinates go through Str, so they take a period as the decimal separator
+    ''' whatever the system's culture. Button2_Click passes Easting as x and Northing as y, start
+    ''' point first.
     ''' </summary>
     Sub DxfLine(ByVal layer, ByVal xs, ByVal ys, ByVal xe, ByVal ye, ByVal cl, ByVal Typ)
 
@@ -1509,17 +1510,17 @@ Public Class exportdxf
         PrintLine(1, SColor)   'Color 
 
         PrintLine(1, "10") 'X value for Start Point
-        PrintLine(1, xs)
+        PrintLine(1, Str(xs))
         PrintLine(1, "20") 'Y
-        PrintLine(1, ys)
+        PrintLine(1, Str(ys))
         PrintLine(1, "30") 'Z
         ' Z is fixed at zero for both ends, so the exported outline is always flat.
         PrintLine(1, "0.00")
 
         PrintLine(1, "11") 'X value for End Point
-        PrintLine(1, xe)
+        PrintLine(1, Str(xe))
         PrintLine(1, "21") 'Y
-        PrintLine(1, ye)
+        PrintLine(1, Str(ye))
         PrintLine(1, "31") 'Z
         PrintLine(1, "0.00")
 
@@ -1546,18 +1547,18 @@ Public Class exportdxf
         PrintLine(1, SColor) 'Color
 
         PrintLine(1, "10")
-        PrintLine(1, x)
+        PrintLine(1, Str(x))
         PrintLine(1, "20")
-        PrintLine(1, y)
+        PrintLine(1, Str(y))
         PrintLine(1, "30")
         PrintLine(1, 0.0F) 'Z 
 
         PrintLine(1, "40")
-        PrintLine(1, size) 'Height
+        PrintLine(1, Str(size)) 'Height
         PrintLine(1, "  1")
         PrintLine(1, txt)
         PrintLine(1, "50")
-        PrintLine(1, angle)
+        PrintLine(1, Str(angle))
         PrintLine(1, "  0")
 
     End Sub

@@ -55,6 +55,19 @@ Public Class ExportDxfTests
         Return f
     End Function
 
+    ''' <summary>
+    ''' Runs act where the system's culture writes a comma as the decimal separator.
+    ''' </summary>
+    Private Shared Sub CommaDecimals(ByVal act As Action)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            act()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     Private Shared Sub SetPoints(ByVal ParamArray xy() As Double)
         classGlobal.numpoints = xy.Length \ 2
         For i As Integer = 0 To classGlobal.numpoints - 1
@@ -117,7 +130,7 @@ Public Class ExportDxfTests
         SetPoints(10, 20, 30.5, 20, 30.5, 45.25)
         Dim f As exportdxf = Browsed("plot.dxf")
         OnTop(Noting("OK"))
-        f.Button2.PerformClick()
+        CommaDecimals(Sub() f.Button2.PerformClick())
         Assert.Equal("Export to DXF", shown)
 
         Dim lines() As String = IO.File.ReadAllLines(f.TextBox1.Text)
@@ -185,7 +198,7 @@ Public Class ExportDxfTests
         FileOpen(1, path, OpenMode.Output)
         Dim f As New exportdxf
         f.dxf_init()
-        f.DxfText("Notes", 12.5, 30, 2.5, 45, 3, "Plot 7")
+        CommaDecimals(Sub() f.DxfText("Notes", 12.5, 30, 2.5, 45, 3, "Plot 7"))
         PrintLine(1, "ENDSEC")
         FileClose(1)
         Dim text = Entities(path, "TEXT").Single()
